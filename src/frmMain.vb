@@ -533,7 +533,7 @@ Public Class frmMain
 
     Private Sub DownloadComplete(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
         ' Set the firmware source file with the "new" info
-        If My.Computer.FileSystem.FileExists(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\PacemakerFirmwareUpdater\" & "firmware.pfw") Then
+        If e.Error Is Nothing AndAlso My.Computer.FileSystem.FileExists(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\PacemakerFirmwareUpdater\" & "firmware.pfw") Then
             edFirmwareFile.Text = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\PacemakerFirmwareUpdater\" & "firmware.pfw"
             FirmwareSource = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\PacemakerFirmwareUpdater\" & "firmware.pfw"
 
@@ -567,7 +567,7 @@ Public Class frmMain
                 ' But only change the next buton state if we are on the PMD Detect page
                 If (MyTabControl.SelectedIndex = PAGE_DETECT) Then
                     btnNext.Visible = True
-                    btnNext.Enabled = True
+                    btnNext.Enabled = mPacemakerPresent
                 End If
             End If
         End Set
