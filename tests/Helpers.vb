@@ -65,7 +65,7 @@ Friend Module Helpers
 
     ' A folder stands in for the Pacemaker's drive root; with FWVersion it holds .Pacemaker/system.xml
     Function ConnectPacemaker(Form As frmMain, Optional FWVersion As String = Nothing) As String
-        Dim Root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & Path.DirectorySeparatorChar
+        Dim Root As String = NewFolder() & Path.DirectorySeparatorChar
         Directory.CreateDirectory(Root & ".Pacemaker")
         If FWVersion IsNot Nothing Then
             File.WriteAllText(Root & ".Pacemaker/system.xml", "<PACE><PRODUCTINFORMATION SERIALNUMBER=""PM-0042"" SWVERSION=""1.5"" FWVERSION=""" & FWVersion & """ BOOTLOADERVERSION=""3""/></PACE>")
@@ -92,9 +92,13 @@ Friend Module Helpers
         Return Answering(DialogResult.OK, Sub() GetType(FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.OpenFileDialog1, Args))
     End Function
 
+    Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    End Function
+
     ' A firmware file in a folder of its own
     Function FirmwareFile(Name As String, Content As Byte()) As String
-        Dim FilePath As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName, Name)
+        Dim FilePath As String = Path.Combine(NewFolder(), Name)
         File.WriteAllBytes(FilePath, Content)
         Return FilePath
     End Function
