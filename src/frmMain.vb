@@ -681,6 +681,7 @@ Public Class frmMain
     Private Sub FileCopyWorker_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles FileCopyWorker.RunWorkerCompleted
         If File.Exists(FirmwareDestination) Then
             txtUpdateInfo.Text = "Installing firmware, please do not disconnect your Pacemaker..."
+            CopyProgressBar.Value = 100
 
             EjectPacemakerFromComputer()
         Else

@@ -48,7 +48,7 @@ Public Class PacemakerTests
     End Sub
 
     Private Sub ApplyUpdate(Answer As DialogResult)
-        Dim Firmware As String = FirmwareFile("DFW_12.pfw", Enumerable.Range(0, 131072).Select(Function(I) CByte(I Mod 251)).ToArray())
+        Dim Firmware As String = FirmwareFile("DFW_12.pfw", Enumerable.Range(0, 100000).Select(Function(I) CByte(I Mod 251)).ToArray())
         WithForm(Sub(Form)
                      Dim OnDevice As String = ToFirmwarePage(Form, "10") & ".Pacemaker/DFW_12.pfw"
                      File.WriteAllText(OnDevice, "older copy")
