@@ -104,6 +104,7 @@ Public Class frmMain
                 MsgBox("The firmware file you have specified does not exist!", MsgBoxStyle.Exclamation, "Pacemaker Firmware File Required")
                 Exit Sub
             End If
+            FirmwareSource = edFirmwareFile.Text
             MyTabControl.SelectedIndex = PAGE_FINISH
             btnNext.Visible = True
             btnNext.Enabled = True
@@ -544,6 +545,12 @@ Public Class frmMain
 
             MyTabControl.SelectedIndex = PAGE_FINISH
         Else
+            ' Leave no partial firmware file behind to be offered for the update
+            Try
+                File.Delete(My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\PacemakerFirmwareUpdater\" & "firmware.pfw")
+            Catch ex As Exception
+
+            End Try
             MsgBox("Download failed - please check your network connection or try again later.", MsgBoxStyle.Critical, "Unable to download selected firmware")
             MyTabControl.SelectedIndex = PAGE_FIRMWARE
         End If
@@ -643,9 +650,9 @@ Public Class frmMain
     Private Sub FileCopyWorker_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles FileCopyWorker.DoWork
         Dim MyProgress As Integer = 0
 
+        Dim FileInput As FileStream = Nothing
+        Dim FileOutput As FileStream = Nothing
         Try
-            Dim FileInput As FileStream
-            Dim FileOutput As FileStream
             Dim BytesRead As Long
             Dim FileSize As Long
             Dim data() As Byte
@@ -670,7 +677,12 @@ Public Class frmMain
                 End If
             Loop
         Catch ex As Exception
-
+            ' Close both files and leave no partial firmware on the Pacemaker
+            If FileInput IsNot Nothing Then FileInput.Close()
+            If FileOutput IsNot Nothing Then
+                FileOutput.Close()
+                File.Delete(FirmwareDestination)
+            End If
         End Try
     End Sub
 
@@ -679,7 +691,7 @@ Public Class frmMain
     End Sub
 
     Private Sub FileCopyWorker_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles FileCopyWorker.RunWorkerCompleted
-        If File.Exists(FirmwareDestination) Then
+        If e.Error Is Nothing AndAlso File.Exists(FirmwareDestination) Then
             txtUpdateInfo.Text = "Installing firmware, please do not disconnect your Pacemaker..."
             CopyProgressBar.Value = 100
 

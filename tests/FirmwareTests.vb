@@ -48,24 +48,27 @@ Public Class FirmwareTests
     <Fact> Sub DownloadSelectedFirmware()
         WithForm(Sub(Form)
                      ToFirmwarePage(Form, "10")
+                     Form.FirmwareListView.Items(1).Selected = True
+                     Form.btnDownloadandInstall.PerformClick()
+                     Assert.Equal(PAGE_DOWNLOAD, Form.MyTabControl.SelectedIndex)
+                     Assert.Equal("Firmware 12", Form.lblDownloadingFirmware.Text)
+                     Assert.True(WaitFor(Function() Form.MyTabControl.SelectedIndex = PAGE_FINISH))
+                     Dim Downloaded As String = Form.edFirmwareFile.Text
+                     Assert.EndsWith("PacemakerFirmwareUpdater\firmware.pfw", Downloaded)
+                     Assert.Equal(File.ReadAllBytes(Path.Combine(ServerFolder, "DFW_12.pfw")), File.ReadAllBytes(Downloaded))
+                     Assert.Equal("&Update", Form.btnNext.Text)
+
+                     ' Back, and a download that fails: no firmware file is left to update with
+                     Form.btnBack.PerformClick()
                      Dim Failed As List(Of String) = Answering(DialogResult.OK, Sub()
-                                                                                   Form.FirmwareListView.Items(0).Tag = "http://updates.example/downloads/PMUpdater/DFW_11.pfw"
-                                                                                   Form.FirmwareListView.Items(0).Selected = True
+                                                                                   Form.FirmwareListView.Items(1).Tag = "http://updates.example/downloads/PMUpdater/DFW_11.pfw"
                                                                                    Form.btnDownloadandInstall.PerformClick()
                                                                                    Assert.Equal(PAGE_DOWNLOAD, Form.MyTabControl.SelectedIndex)
                                                                                    WaitFor(Function() Form.MyTabControl.SelectedIndex <> PAGE_DOWNLOAD)
                                                                                End Sub)
                      Assert.StartsWith("Download failed", Assert.Single(Failed))
                      Assert.Equal(PAGE_FIRMWARE, Form.MyTabControl.SelectedIndex)
-
-                     Form.FirmwareListView.Items(1).Selected = True
-                     Form.btnDownloadandInstall.PerformClick()
-                     Assert.Equal(PAGE_DOWNLOAD, Form.MyTabControl.SelectedIndex)
-                     Assert.Equal("Firmware 12", Form.lblDownloadingFirmware.Text)
-                     Assert.True(WaitFor(Function() Form.MyTabControl.SelectedIndex = PAGE_FINISH))
-                     Assert.EndsWith("PacemakerFirmwareUpdater\firmware.pfw", Form.edFirmwareFile.Text)
-                     Assert.Equal(File.ReadAllBytes(Path.Combine(ServerFolder, "DFW_12.pfw")), File.ReadAllBytes(Form.edFirmwareFile.Text))
-                     Assert.Equal("&Update", Form.btnNext.Text)
+                     Assert.False(File.Exists(Downloaded))
                  End Sub)
     End Sub
 End Class

@@ -47,6 +47,43 @@ Public Class PacemakerTests
         ApplyUpdate(DialogResult.No)
     End Sub
 
+    ' The Pacemaker is full partway through the copy: the update fails and no part of the firmware stays on it
+    <Fact> Sub ApplyUpdateOnAFullPacemaker()
+        Dim Firmware As String = FirmwareFile("DFW_12.pfw", New Byte(99999) {})
+        WithForm(Sub(Form)
+                     Dim OnDevice As String = ToFirmwarePage(Form, "10") & ".Pacemaker/DFW_12.pfw"
+                     ChooseFile(Form, Firmware)
+                     ' Files can't grow past 64 KiB while Update runs: a write past it fails, as on a full device
+                     Dim Limit As RLimit
+                     getrlimit(RLIMIT_FSIZE, Limit)
+                     Dim Unlimited As ULong = Limit.Current
+                     signal(SIGXFSZ, New IntPtr(1))
+                     Limit.Current = 65536
+                     setrlimit(RLIMIT_FSIZE, Limit)
+                     Dim Told As List(Of String)
+                     Try
+                         Told = Answering(DialogResult.OK, Sub()
+                                                              Form.btnNext.PerformClick()
+                                                              WaitFor(Function() Not Form.FileCopyWorker.IsBusy)
+                                                          End Sub)
+                     Finally
+                         Limit.Current = Unlimited
+                         setrlimit(RLIMIT_FSIZE, Limit)
+                     End Try
+                     Assert.Equal({"It was not possible to copy the firmware file to your Pacemaker, sorry!"}, Told)
+                     Assert.False(File.Exists(OnDevice))
+                 End Sub)
+    End Sub
+
+    Private Structure RLimit
+        Public Current As ULong
+        Public Maximum As ULong
+    End Structure
+    Private Const RLIMIT_FSIZE As Integer = 1, SIGXFSZ As Integer = 25
+    Private Declare Function getrlimit Lib "libc" (Resource As Integer, ByRef Limit As RLimit) As Integer
+    Private Declare Function setrlimit Lib "libc" (Resource As Integer, ByRef Limit As RLimit) As Integer
+    Private Declare Function signal Lib "libc" (Number As Integer, Handler As IntPtr) As IntPtr
+
     Private Sub ApplyUpdate(Answer As DialogResult)
         Dim Firmware As String = FirmwareFile("DFW_12.pfw", Enumerable.Range(0, 100000).Select(Function(I) CByte(I Mod 251)).ToArray())
         WithForm(Sub(Form)

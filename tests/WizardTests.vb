@@ -49,7 +49,7 @@ Public Class WizardTests
 
     <Fact> Sub TypedFirmwarePathAndNext()
         WithForm(Sub(Form)
-                     ToFirmwarePage(Form, "10")
+                     Dim Root As String = ToFirmwarePage(Form, "10")
                      Assert.False(Form.btnNext.Enabled)
                      ' Back from the Apply Update page, Next serves the typed path
                      Dim Firmware As String = FirmwareFile("DFW_12.pfw", {})
@@ -64,10 +64,15 @@ Public Class WizardTests
                      Form.edFirmwareFile.Text = Firmware & ".missing"
                      Assert.Equal({"The firmware file you have specified does not exist!"}, Answering(DialogResult.OK, AddressOf Form.btnNext.PerformClick))
                      Assert.Equal(PAGE_FIRMWARE, Form.MyTabControl.SelectedIndex)
-                     Form.edFirmwareFile.Text = Firmware
+                     ' Another file typed than the one chosen before: Update copies the typed one
+                     Dim Typed As String = FirmwareFile("DFW_13.pfw", {1, 2, 3})
+                     Form.edFirmwareFile.Text = Typed
                      Form.btnNext.PerformClick()
                      Assert.Equal(PAGE_FINISH, Form.MyTabControl.SelectedIndex)
                      Assert.Equal("&Update", Form.btnNext.Text)
+                     Form.btnNext.PerformClick()
+                     WaitFor(Function() Not Form.FileCopyWorker.IsBusy)
+                     Assert.Equal({1, 2, 3}, File.ReadAllBytes(Root & ".Pacemaker/DFW_13.pfw"))
                  End Sub)
     End Sub
 
