@@ -54,29 +54,29 @@
                 ' With headers hidden, the page covers the whole control, header strip included.
                 Return New Drawing.Rectangle(0, 0, Me.Width, Me.Height)
             End If
-            Dim rr, rst As Integer
+            Dim RowSize, HeaderSize As Integer
             ' Top and Bottom come first in TabAlignment, so this picks the header row thickness:
             ' height for top or bottom tabs, width for side tabs.
             If Me.Alignment <= TabAlignment.Bottom Then
-                rr = ItemSize.Height
+                RowSize = ItemSize.Height
             Else
-                rr = ItemSize.Width
+                RowSize = ItemSize.Width
             End If
             If Me.Appearance = TabAppearance.Normal Then
                 ' For example, ItemSize.Height 20 with 2 rows gives 5 + 40 = 45 pixels of header.
-                rst = 5 + rr * Me.RowCount
+                HeaderSize = 5 + RowSize * Me.RowCount
             Else
-                rst = (3 + rr) * Me.RowCount
+                HeaderSize = (3 + RowSize) * Me.RowCount
             End If
             Select Case Me.Alignment
                 Case TabAlignment.Top
-                    Return New Drawing.Rectangle(4, rst, Me.Width - 8, Me.Height - rst - 4)
+                    Return New Drawing.Rectangle(4, HeaderSize, Me.Width - 8, Me.Height - HeaderSize - 4)
                 Case TabAlignment.Bottom
-                    Return New Drawing.Rectangle(4, 4, Me.Width - 8, Me.Height - rst - 4)
+                    Return New Drawing.Rectangle(4, 4, Me.Width - 8, Me.Height - HeaderSize - 4)
                 Case TabAlignment.Left
-                    Return New Drawing.Rectangle(rst, 4, Me.Width - rst - 4, Me.Height - 8)
+                    Return New Drawing.Rectangle(HeaderSize, 4, Me.Width - HeaderSize - 4, Me.Height - 8)
                 Case TabAlignment.Right
-                    Return New Drawing.Rectangle(4, 4, Me.Width - rst - 4, Me.Height - 8)
+                    Return New Drawing.Rectangle(4, 4, Me.Width - HeaderSize - 4, Me.Height - 8)
             End Select
             Return Nothing
         End Get
