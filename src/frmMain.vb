@@ -191,7 +191,7 @@ Public Class frmMain
     Private Function VerifyFirmwareVersion(ByRef FirmwareFilename As String, ByVal CurrentVersion As String)
         Dim FoundDot As Integer
         Dim FirmwareBase As String
-        Dim PacemakerSoftwareVersion As Integer = 0
+        Dim PacemakerFirmwareVersion As Integer = 0
         Dim CandiateFirmwareVer As Integer = 0
 
         Dim AllowMarginalUpgrade As Boolean = False ' Allow upgrading with the same firmware version (for testing!)
@@ -199,7 +199,7 @@ Public Class frmMain
         ' Get the current firmware version on the Pacemaker
         Try
 
-            PacemakerSoftwareVersion = Integer.Parse(CurrentVersion)
+            PacemakerFirmwareVersion = Integer.Parse(CurrentVersion)
         Catch ex As Exception
             Return False
         End Try
@@ -215,8 +215,8 @@ Public Class frmMain
                 Try
                     CandiateFirmwareVer = Integer.Parse(FirmwareBase)
 
-                    ' CandiateFirmwareVer should equal PacemakerSoftwareVersion if the user is just unable to play their files.. so is allowed
-                    If CandiateFirmwareVer >= PacemakerSoftwareVersion Then Return True
+                    ' CandiateFirmwareVer should equal PacemakerFirmwareVersion if the user is just unable to play their files.. so is allowed
+                    If CandiateFirmwareVer >= PacemakerFirmwareVersion Then Return True
                     MsgBox("Due to changes in the database structure a firmware downgrade is not possible using this application!", MsgBoxStyle.Exclamation, "Pacemaker Firmware File Required")
                     Return False
                 Catch ex As Exception
