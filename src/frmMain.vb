@@ -373,7 +373,7 @@ Public Class frmMain
         MyReader.ReadToFollowing("type")
         CurrentFirmware.Type = MyReader.ReadString
 
-        If ((CurrentFirmware.Type.ToUpper().ToString = "BETA") Or (CurrentFirmware.Type.ToUpper().ToString = "ALPHA")) And Not ChkBetaFirmware.Checked Then
+        If ((CurrentFirmware.Type.ToUpper() = "BETA") Or (CurrentFirmware.Type.ToUpper() = "ALPHA")) And Not ChkBetaFirmware.Checked Then
             Exit Sub
         End If
 
